@@ -19,7 +19,7 @@ Module equationDraw
     Private currPen As Pen
 
     'the types of drawing
-    Private workingTypes() As String
+    Private workingTypes() As String = {"bar", "fract", "hat", "left", "limits", "nolimits", "power", "right", "sqrt", "subscript"}
 
     'bool stating if a part of an equation should be displayed in bold face
     Private bold As Boolean
@@ -500,6 +500,20 @@ Module equationDraw
             vCenter = subTokens.Item(0).vCenter + (subTokens.Item(1).size.Height) / 2
         End Sub
 
+        ''' <summary>
+        ''' The script is as big as its content. A power's center line is its bottom edge and a
+        ''' subscript's its top edge, so they sit above and below the line they follow.
+        ''' </summary>
+        Private Sub measureScript()
+            size = New SizeF
+            For Each subTok In subTokens
+                subTok.measureToken()
+                size.Width = Math.Max(size.Width, subTok.size.Width)
+                size.Height = Math.Max(size.Height, subTok.size.Height)
+            Next
+            vCenter = If(type.ToLower() = "power", size.Height, 0)
+        End Sub
+
         Private Sub measureSqrt()
             subTokens.Item(0).measureToken()
             subTokens.Item(1).measureToken()
@@ -646,6 +660,13 @@ Module equationDraw
             Next
         End Sub
 
+        ''' <summary>
+        ''' drawExtremes draws the bracket at child 0's offset, which is the token's own corner.
+        ''' </summary>
+        Private Sub positionExtremes()
+            subTokens.Item(0).location = New PointF(0, 0)
+        End Sub
+
         'sets the location of the substef
         Private Sub positionFract()
             ' Both parts are centered across the width. The denominator starts below the numerator
@@ -680,6 +701,42 @@ Module equationDraw
                 currHeight += subToken.size.Height
             Next
             type = "equation"
+        End Sub
+
+        ''' <summary>
+        ''' Upper part on top, base below it and lower part at the bottom, each centered across the
+        ''' width, as measureLimits stacks them.
+        ''' </summary>
+        Private Sub positionLimits()
+            subTokens.Item(1).location = New PointF((size.Width - subTokens.Item(1).size.Width) / 2, 0)
+            subTokens.Item(0).location = New PointF((size.Width - subTokens.Item(0).size.Width) / 2, subTokens.Item(1).size.Height)
+            subTokens.Item(2).location = New PointF((size.Width - subTokens.Item(2).size.Width) / 2, subTokens.Item(1).size.Height + subTokens.Item(0).size.Height)
+
+            subTokens.Item(0).position()
+            subTokens.Item(1).position()
+            subTokens.Item(2).position()
+        End Sub
+
+        ''' <summary>
+        ''' The base is pushed down half the upper part's height; both scripts sit right of it, the
+        ''' upper one at the top and the lower one at the bottom, as measureNoLimits sizes them.
+        ''' </summary>
+        Private Sub positionNoLimits()
+            subTokens.Item(0).location = New PointF(0, subTokens.Item(1).size.Height / 2)
+            subTokens.Item(1).location = New PointF(subTokens.Item(0).size.Width, 0)
+            subTokens.Item(2).location = New PointF(subTokens.Item(0).size.Width, size.Height - subTokens.Item(2).size.Height)
+
+            subTokens.Item(0).position()
+            subTokens.Item(1).position()
+            subTokens.Item(2).position()
+        End Sub
+
+        'the script's content fills it from the corner
+        Private Sub positionScript()
+            For Each subTok In subTokens
+                subTok.location = New PointF(0, 0)
+                subTok.position()
+            Next
         End Sub
 
         Private Sub positionSqrt()
@@ -787,6 +844,44 @@ Module equationDraw
                 g.DrawLine(tempPen, location.X + subTokens.Item(2).size.Width * 99 / 101, subTokens.Item(2).location.Y + location.Y, location.X + size.Width, subTokens.Item(2).location.Y + location.Y)
             End If
 
+        End Sub
+
+        ''' <summary>
+        ''' Draws each character where measureText measured it, in the same font and style.
+        ''' </summary>
+        Private Sub drawText(ByVal location As PointF)
+            Dim math As String = "()+-*/1234567890="
+            Dim x As Single = location.X
+
+            For i As Integer = 0 To value.Length - 1
+                For b As Integer = 0 To math.Length - 1
+                    If value(i) = "ແ" Then
+                        bold = Not bold
+                        Exit For
+                    End If
+
+                    If bold Then
+                        Using boldFont As New Font(font.FontFamily, font.Size, FontStyle.Bold, font.Unit)
+                            betterDrawString(value(i), boldFont, New PointF(x, location.Y))
+                            x += betterMeasureString(value(i), boldFont).Width
+                        End Using
+                        Exit For
+                    End If
+
+                    If (value(i) = math(b)) Or notItalic Then
+                        betterDrawString(value(i), font, New PointF(x, location.Y))
+                        x += betterMeasureString(value(i), font).Width
+                        Exit For
+                    End If
+
+                    If b = math.Length - 1 Then
+                        Using italicFont As New Font(font.FontFamily, font.Size, FontStyle.Italic, font.Unit)
+                            betterDrawString(value(i), italicFont, New PointF(x, location.Y))
+                            x += betterMeasureString(value(i), italicFont).Width
+                        End Using
+                    End If
+                Next
+            Next
         End Sub
 
         'pretty...
@@ -1998,10 +2093,53 @@ Module equationDraw
     End Function
 
     ''' <summary>
+    ''' Parses latex, lays it out and draws it with pen as large as fits in size; the bitmap is as big
+    ''' as the equation, so one side may come back smaller than size. boldFace starts the bold toggle
+    ''' and flash shows the cursor.
+    ''' </summary>
+    Public Function EqToImage(ByVal latex As String, ByVal size As Size, ByVal pen As Pen, ByVal fontName As String, ByVal boldFace As Boolean, ByVal flash As Boolean) As Bitmap
+        currPen = pen
+        equationDraw.flash = flash
+
+        Dim root As token = parse(latex, New Font(fontName, 100, GraphicsUnit.Pixel))
+
+        'measure at 100 px, then scale the font so the equation fits both ways
+        bold = boldFace
+        root.setFontSizeForAllChildren(root.font)
+        root.measureToken()
+        Dim scale As Single = Math.Min(size.Width / root.size.Width, size.Height / root.size.Height)
+        root.font = New Font(root.font.FontFamily, root.font.Size * scale, GraphicsUnit.Pixel)
+
+        bold = boldFace
+        root.Layout()
+
+        finalImage = New Bitmap(Math.Max(1, CInt(Math.Ceiling(root.size.Width))), Math.Max(1, CInt(Math.Ceiling(root.size.Height))))
+        g = Graphics.FromImage(finalImage)
+        g.SmoothingMode = SmoothingMode.AntiAlias
+        bold = boldFace
+        root.draw(New PointF(0, 0))
+        g.Dispose()
+
+        Return finalImage
+    End Function
+
+    ''' <summary>
     ''' Both arrays are read as "command symbol" entries split at the first space; parsing and
     ''' suggestions read them, so they must be set first.
     ''' </summary>
-    Public names() As String
-    Public operators() As String
+    Public names() As String = {
+        "emptyset ∅", "prod ∏", "sum ∑", "surd √", "infty ∞", "angle ∠", "int ∫", "therefore ∴",
+        "Alpha Α", "Beta Β", "Gamma Γ", "Delta Δ", "Epsilon Ε", "Zeta Ζ", "Eta Η", "Theta Θ",
+        "Iota Ι", "Kappa Κ", "Lambda Λ", "Mu Μ", "Nu Ν", "Xi Ξ", "Omicron Ο", "Pi Π", "Rho Ρ",
+        "Sigma Σ", "Tau Τ", "Upsilon Υ", "Phi Φ", "Chi Χ", "Psi Ψ", "Omega Ω",
+        "alpha α", "beta β", "gamma γ", "delta δ", "epsilon ε", "zeta ζ", "eta η", "theta θ",
+        "iota ι", "kappa κ", "lambda λ", "mu μ", "nu ν", "xi ξ", "omicron ο", "pi π", "rho ρ",
+        "varsigma ς", "sigma σ", "tau τ", "upsilon υ", "phi φ", "chi χ", "psi ψ", "omega ω"
+    }
+    Public operators() As String = {
+        "propto ∝", "wedge ∧", "vee ∨", "cup ∪", "sim ∼", "cong ≅", "approx ≈", "neq ≠", "equiv ≡",
+        "leq ≤", "geq ≥", "perp ⊥", "cdot ⋅", "leftarrow ←", "uparrow ↑", "rightarrow →",
+        "downarrow ↓", "leftrightarrow ↔"
+    }
 
 End Module

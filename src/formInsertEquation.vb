@@ -375,12 +375,35 @@ Public Class formInsertEquation
         currIndex = index
     End Sub
 
+    ''' <summary>
+    ''' Keeps the text of the segments between the selection's two ends, in order; commands and
+    ''' brackets are left out.
+    ''' </summary>
     Private Sub copy()
+        If Not currSelect.active Then Exit Sub
+        Dim first, firstChar, last, lastChar As Integer
+        With currSelect
+            If .startIndex < .endIndex OrElse (.startIndex = .endIndex AndAlso .startCharNum <= .endCharNum) Then
+                first = .startIndex : firstChar = .startCharNum : last = .endIndex : lastChar = .endCharNum
+            Else
+                first = .endIndex : firstChar = .endCharNum : last = .startIndex : lastChar = .startCharNum
+            End If
+        End With
 
+        currSelect.copiedString = ""
+        For i As Integer = Math.Max(0, first) To Math.Min(last, equation.Count - 1)
+            If Array.IndexOf(skip, equation(i)) = -1 Then
+                Dim s As Integer = If(i = first, Math.Min(firstChar, equation(i).Length), 0)
+                Dim e As Integer = If(i = last, Math.Min(lastChar, equation(i).Length), equation(i).Length)
+                If e > s Then currSelect.copiedString &= equation(i).Substring(s, e - s)
+            End If
+        Next
     End Sub
 
     Private Sub paste()
-
+        equation(currIndex) = equation(currIndex).Substring(0, textCursor) + currSelect.copiedString + equation(currIndex).Substring(textCursor)
+        textCursor += currSelect.copiedString.Length
+        draw()
     End Sub
 
     Private Sub moveLeftWithCursor()
@@ -446,7 +469,7 @@ Public Class formInsertEquation
             failure = True
             currIndex -= 1
             If currSelect.active = True And moveCurrSelect = True Then
-                currSelect.startIndex -= 1
+                currSelect.endIndex -= 1
             End If
             If currIndex < 0 Then
                 moveRight(False)
@@ -872,7 +895,9 @@ Public Class formInsertEquation
                 End If
 
             Case Keys.ShiftKey
-
+                ' The selection starts where the cursor is when Shift goes down.
+                If Not shift Then currSelect.activate(currIndex, textCursor)
+                shift = True
         End Select
     End Sub
 
@@ -882,8 +907,8 @@ Public Class formInsertEquation
             ' instead.
             Case Keys.Back
                 'e.KeyChar needs to be handled elsewhere so that it isnt annoying
-            Case 23
-                'nothing
+            Case 3, 22, 23
+                'nothing (Ctrl+C and Ctrl+V are handled in KeyDown)
             Case Else
                 equation(currIndex) = equation(currIndex).Substring(0, textCursor) + e.KeyChar.ToString + equation(currIndex).Substring(textCursor)
                 textCursor += e.KeyChar.ToString.Length

@@ -119,6 +119,17 @@ Partial Public Class formMain
 
         pageRearrangeThumbs()
     End Sub
+    ''' <summary>
+    ''' Fits the page to panelMain's width and at least its height, so a page grown by Add space keeps
+    ''' its height. Returns True when the size changed.
+    ''' </summary>
+    Private Function pageResize(ByVal index As Integer) As Boolean
+        Dim oldSize As Size = pages(index).size
+        pages(index).size = New Size(panelMain.Width, Math.Max(oldSize.Height, panelMain.Height))
+        pageRefreshThumb(index)
+        Return pages(index).size <> oldSize
+    End Function
+
     Private Sub pageThumbClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         'switch current page to the one that was clicked on
 

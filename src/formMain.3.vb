@@ -300,7 +300,7 @@ Partial Public Class formMain
         'Add erase points to region
         For i = 0 To pointBuffer.Count - 1
             eraserCurve = New Drawing2D.GraphicsPath
-            eraserCurve.AddEllipse(pointBuffer(i).X - eraserSize / 2, pointBuffer(i).Y - eraserSize / 2, eraserSize, eraserSize)
+            eraserCurve.AddEllipse(CSng(pointBuffer(i).X - eraserSize / 2), CSng(pointBuffer(i).Y - eraserSize / 2), eraserSize, eraserSize)
             eraserRegion.Union(eraserCurve)
             If i > 0 Then
                 eraserCurve = New Drawing2D.GraphicsPath
@@ -545,7 +545,7 @@ Partial Public Class formMain
                 ' Text items hold RTF as UTF-8, stored in page coordinates and shifted by the
                 ' scroll position for drawing.
                 textDraw(enc.GetString(i.data), i.location - New Size(0, currScrollPos), Size, g)
-            Case item.types.image_emb
+            Case item.types.image
                 If Not i.imgCacheLoaded Then
                     ' The stream given to Bitmap is left open, because GDI+ needs it for as long
                     ' as the bitmap lives. The decoded image is cached so it is decoded only once.
@@ -553,7 +553,7 @@ Partial Public Class formMain
                     i.imgCacheLoaded = True
                 End If
                 g.DrawImage(i.imgCache, New Rectangle(i.location - New Size(0, currScrollPos), i.size))
-            Case item.types.image
+            Case item.types.equation
                 If Not i.imgCacheLoaded Then
                     Using ms As New MemoryStream(i.data),
                         br As New BinaryReader(ms)

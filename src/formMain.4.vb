@@ -117,10 +117,10 @@ Partial Public Class formMain
 
     Private Sub picInsRender()
         Dim memStream As New MemoryStream
-        picInsPicturebox.Image.Save(memStream, Drawing.Imaging.ImageFormat.Png) ' save image
+        picInsPicturebox.Image.Save(memStream, System.Drawing.Imaging.ImageFormat.Png) ' save image
         ' The image is kept as PNG bytes, so the page item does not depend on the picture box's
         ' bitmap. Panel coordinates plus currScrollPos give page coordinates.
-        currPage.items.Add(New item(item.types.picture, memStream.ToArray, New Point(picInsertBox.Location.X + 7, picInsertBox.Location.Y + 7 + currScrollPos), New Size(picInsPicturebox.Width, picInsPicturebox.Height)))
+        currPage.items.Add(New item(item.types.image, memStream.ToArray, New Point(picInsertBox.Location.X + 7, picInsertBox.Location.Y + 7 + currScrollPos), New Size(picInsPicturebox.Width, picInsPicturebox.Height)))
         memStream.Close()
 
         picInsHide()
@@ -176,7 +176,7 @@ Partial Public Class formMain
             Using imgStream As New MemoryStream
                 ' The image is re-rendered at the box's current size so the stored picture is not
                 ' a stretched copy of the preview.
-                equationDraw.EqToImage(equInsStr, equInsPicturebox.Size, currPen, "Times New Roman", False, True).Save(imgStream, Drawing.Imaging.ImageFormat.Png) ' save image
+                equationDraw.EqToImage(equInsStr, equInsPicturebox.Size, currPen, "Times New Roman", False, True).Save(imgStream, System.Drawing.Imaging.ImageFormat.Png) ' save image
                 bw.Write(imgStream.ToArray)
             End Using
         End Using

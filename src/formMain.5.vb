@@ -314,6 +314,8 @@ Partial Public Class formMain
         text = 1
         picture = 2
         equation = 3
+        [erase] = 4
+        select_ = 5
     End Enum
 
     Enum backgrounds As Byte

@@ -20,7 +20,7 @@ Public Class selection
     ''' Start and end are set to the same point, so the selection is empty until the end is moved.
     ''' </summary>
     Public Sub activate(ByVal currIndex As Integer, ByVal textCursor As Integer)
-        active = False
+        active = True
         startIndex = currIndex
         startCharNum = textCursor
         endIndex = currIndex
