@@ -1,0 +1,62 @@
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Reaches formMain the way My.MyApplication does (its default instance) and reads or calls its
+''' private members by name.
+''' </summary>
+Module Helpers
+    Private Const all As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Function StartMainForm() As formMain
+        WhiteboardNotepad.My.MyProject.Forms.formMain = Nothing
+        Dim f As formMain = WhiteboardNotepad.My.MyProject.Forms.formMain
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    Function GetField(ByVal obj As Object, ByVal name As String) As Object
+        Return obj.GetType().GetField(name, all).GetValue(obj)
+    End Function
+
+    Sub SetField(ByVal obj As Object, ByVal name As String, ByVal value As Object)
+        obj.GetType().GetField(name, all).SetValue(obj, value)
+    End Sub
+
+    Function CallPrivate(ByVal obj As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return obj.GetType().GetMethod(name, all).Invoke(obj, args)
+    End Function
+
+    ''' <summary>Raises a control's protected On... event method, as the window system would.</summary>
+    Sub Raise(ByVal ctrl As Control, ByVal name As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(name, all).Invoke(ctrl, New Object() {e})
+    End Sub
+
+    Sub Drag(ByVal ctrl As Control, ByVal ParamArray pts() As Point)
+        Raise(ctrl, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, pts(0).X, pts(0).Y, 0))
+        For Each p In pts.Skip(1)
+            Raise(ctrl, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, p.X, p.Y, 0))
+        Next
+        Dim last = pts(pts.Length - 1)
+        Raise(ctrl, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, last.X, last.Y, 0))
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next modal dialog (a message box) with the given result once it is open.
+    ''' </summary>
+    Sub AnswerNextDialog(ByVal result As DialogResult)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If f.Modal Then
+                                       t.Stop()
+                                       f.DialogResult = result
+                                       Return
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+End Module
