@@ -205,7 +205,8 @@ Partial Public Class formMain
         ' A white pen is the eraser. It is drawn five times wider with the page background brush
         ' so the background shows through. Because the same Pen object is changed, it is restored
         ' afterwards.
-        If p.Color = Color.White Then
+        Dim eraser As Boolean = p.Color = Color.White
+        If eraser Then
             With p
                 .Width *= 5
             End With
@@ -222,12 +223,13 @@ Partial Public Class formMain
             Case Else
                 gr.DrawLines(p, pts.ToArray)
         End Select
-        If p.Color = Color.White Then
+        ' The colour is read once above; a pen holding a texture brush has none to read.
+        If eraser Then
             With p
                 .Width /= 5
             End With
-            ' Restoring the white brush keeps the pen recognisable as the eraser by its colour.
-            p.Brush = Brushes.White
+            ' Restoring the named colour White keeps the pen recognisable as the eraser.
+            p.Color = Color.White
         End If
     End Sub
 

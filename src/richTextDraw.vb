@@ -52,7 +52,7 @@ Public Class richTextDraw
                     groupSemicolonAction()
                 Case Else
                     currStr += rtf(index)
-                    If currStr = vbCrLf Then        'this prevents the current string from going onto the next line in the case of new lines.
+                    If currStr = vbCrLf OrElse currStr = vbLf Then        'this prevents the current string from going onto the next line in the case of new lines.
                         currStr = ""
                     End If
             End Select
@@ -112,7 +112,7 @@ Public Class richTextDraw
 
     Private Sub openNewGroup()
         ' parseKeyword searches from the brace to the next backslash, so the group type comes from
-        ' the first keyword inside it. Only these four keywords push an entry.
+        ' the first keyword inside it. Every group pushes an entry, so closeGroup can pop it.
         Dim kw As String = parseKeyword()
 
         If kw = "fonttbl" Then
@@ -123,6 +123,9 @@ Public Class richTextDraw
             groups.Push(groupTypes.fontFile)
         ElseIf kw = "rtf" Then
             groups.Push(groupTypes.file)
+        Else
+            ' Any other group, such as "{\*\generator ...}", draws nothing until its "}".
+            groups.Push(groupTypes.none)
         End If
 
         currStr = ""
