@@ -1253,7 +1253,7 @@ Module equationDraw
                 End If
 
                 If Not currToken.value.IndexOf(operators(k).Substring(beginLoc + 1)) = -1 Then
-                    currToken.value = currToken.value.Substring(0, currToken.value.IndexOf(operators(k).Substring(beginLoc + 1))) + "Ͽ" + operators(k).Substring(beginLoc + 1) + "Ͽ" + currToken.value.Substring(currToken.value.IndexOf(operators(k).Substring(beginLoc + 1)))
+                    currToken.value = currToken.value.Substring(0, currToken.value.IndexOf(operators(k).Substring(beginLoc + 1))) + "Ͽ" + operators(k).Substring(beginLoc + 1) + "Ͽ" + currToken.value.Substring(currToken.value.IndexOf(operators(k).Substring(beginLoc + 1)) + 1)
                     currToken.type = "text"
                     currToken.notItalic = True
                     Return True

@@ -155,7 +155,7 @@ Public Class formInsertEquation
 
         If insSym.DialogResult = Windows.Forms.DialogResult.OK And insSym.charsToInsert <> "" Then
             equation(currIndex) = equation(currIndex).Substring(0, textCursor) + insSym.charsToInsert + equation(currIndex).Substring(textCursor)
-            textCursor += 1
+            textCursor += insSym.charsToInsert.Length
             draw()
         End If
     End Sub

@@ -60,9 +60,9 @@ Partial Public Class formMain
         changeCurrThumbnail()
     End Sub
     Private Sub pageDelete()
-        ' The thumbnail is removed by position, so the order of panelPages' controls has to follow
-        ' the page numbers.
-        panelPages.Controls.RemoveAt(currPage.number)
+        ' The thumbnail is removed by reference, since moved and inserted pages leave panelPages'
+        ' controls in another order than the page numbers.
+        panelPages.Controls.Remove(currPage.icon)
         pages.Remove(currPage.number)
         pageRecalculateNumbers()
         pageRearrangeThumbs()
