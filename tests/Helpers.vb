@@ -44,19 +44,34 @@ Module Helpers
     End Sub
 
     ''' <summary>
-    ''' Answers the next modal dialog (a message box) with the given result once it is open.
+    ''' Runs act on the next modal dialog (a message box or a form) once it is open.
     ''' </summary>
-    Sub AnswerNextDialog(ByVal result As DialogResult)
-        Dim t As New Timer With {.Interval = 100}
+    Sub WhenDialogOpens(ByVal act As Action(Of Form))
+        Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                   If f.Modal Then
-                                       t.Stop()
-                                       f.DialogResult = result
-                                       Return
-                                   End If
-                               Next
+                               Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                               If dlg IsNot Nothing Then
+                                   t.Stop()
+                                   act(dlg)
+                               End If
                            End Sub
         t.Start()
     End Sub
+
+    Sub AnswerNextDialog(ByVal result As DialogResult)
+        WhenDialogOpens(Sub(d) d.DialogResult = result)
+    End Sub
+
+    Sub Click(ByVal ctrl As Control, ByVal p As Point)
+        Raise(ctrl, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0))
+        Raise(ctrl, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0))
+    End Sub
+
+    Function Marks(ByVal f As formMain) As IList
+        Return GetField(f, "currPage").marks
+    End Function
+
+    Function Items(ByVal f As formMain) As IList
+        Return GetField(f, "currPage").items
+    End Function
 End Module
