@@ -31,7 +31,7 @@ Module Helpers
 
     ''' <summary>Raises a control's protected On... event method, as the window system would.</summary>
     Sub Raise(ByVal ctrl As Control, ByVal name As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(name, all).Invoke(ctrl, New Object() {e})
+        ctrl.GetType().GetMethod(name, all).Invoke(ctrl, New Object() {e})
     End Sub
 
     Sub Drag(ByVal ctrl As Control, ByVal ParamArray pts() As Point)
