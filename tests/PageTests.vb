@@ -63,8 +63,9 @@ Public Class PageTests
         f.tsBtnPageMovedown.PerformClick()
         Assert.Equal("1200", Numbers(f))
         ' Delete takes the page and its own thumbnail away.
+        CallPrivate(f, "pageSwitch", 2)
         f.tsBtnPageDelete.PerformClick()
-        Assert.Equal("100", Numbers(f))
+        Assert.Equal("120", Numbers(f))
         Dim thumbs = f.panelPages.Controls.Cast(Of Control)().OrderBy(Function(c) c.Top).ToList()
         For i = 0 To pages.Count - 1
             Assert.Same(pages(i).icon, thumbs(i))
