@@ -18,7 +18,9 @@ Module Helpers
     End Function
 
     Function GetField(ByVal obj As Object, ByVal name As String) As Object
-        Return obj.GetType().GetField(name, all).GetValue(obj)
+        ' WithEvents fields are properties over a hidden field.
+        Dim fld = obj.GetType().GetField(name, all)
+        Return If(fld IsNot Nothing, fld.GetValue(obj), obj.GetType().GetProperty(name, all).GetValue(obj))
     End Function
 
     Sub SetField(ByVal obj As Object, ByVal name As String, ByVal value As Object)
