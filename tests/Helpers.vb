@@ -64,6 +64,16 @@ Module Helpers
         WhenDialogOpens(Sub(d) d.DialogResult = result)
     End Sub
 
+    ''' <summary>
+    ''' Types path into the next file dialog's name box and presses its Open or Save button.
+    ''' </summary>
+    Sub AnswerFileDialog(ByVal path As String)
+        WhenDialogOpens(Sub(d)
+                            d.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = path
+                            d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                        End Sub)
+    End Sub
+
     Sub Click(ByVal ctrl As Control, ByVal p As Point)
         Raise(ctrl, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0))
         Raise(ctrl, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0))
