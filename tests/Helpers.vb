@@ -51,14 +51,19 @@ Module Helpers
     Sub WhenDialogOpens(ByVal act As Action(Of Form))
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
-                               Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                               Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso Not answered.Contains(f))
                                If dlg IsNot Nothing Then
                                    t.Stop()
+                                   ' A dialog counts as answered until it is hidden; file dialogs come back.
+                                   answered.Add(dlg)
+                                   AddHandler dlg.VisibleChanged, Sub() If Not dlg.Visible Then answered.Remove(dlg)
                                    act(dlg)
                                End If
                            End Sub
         t.Start()
     End Sub
+
+    Private ReadOnly answered As New HashSet(Of Form)
 
     Sub AnswerNextDialog(ByVal result As DialogResult)
         WhenDialogOpens(Sub(d) d.DialogResult = result)
@@ -67,10 +72,17 @@ Module Helpers
     ''' <summary>
     ''' Types path into the next file dialog's name box and presses its Open or Save button.
     ''' </summary>
-    Sub AnswerFileDialog(ByVal path As String)
+    Sub AnswerFileDialog(ByVal path As String, Optional ByVal andThen As Action = Nothing)
         WhenDialogOpens(Sub(d)
-                            d.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = path
-                            d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                            ' Mono's file view loads in the background; pressing too early can deadlock it.
+                            Dim wait As New Timer With {.Interval = 700}
+                            AddHandler wait.Tick, Sub()
+                                                      wait.Stop()
+                                                      d.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = path
+                                                      d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                                                      If andThen IsNot Nothing Then andThen()
+                                                  End Sub
+                            wait.Start()
                         End Sub)
     End Sub
 

@@ -14,3 +14,19 @@ Public Class StartTests
         f.Close()
     End Sub
 End Class
+
+Public Class AboutTests
+    <Fact>
+    Sub AboutOpensAndCloses()
+        Dim f = StartMainForm()
+        Dim shown As formAbout = Nothing
+        WhenDialogOpens(Sub(d)
+                            shown = d
+                            shown.btnOK.PerformClick()
+                        End Sub)
+        f.miAbout.PerformClick()
+        Assert.Equal("Whiteboard Notepad", shown.lblTitle.Text)
+        Assert.False(shown.Visible)
+        f.Dispose()
+    End Sub
+End Class
