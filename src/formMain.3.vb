@@ -437,6 +437,8 @@ Partial Public Class formMain
             saved = True
         Catch
             MessageBox.Show("There was an error reading the file.")
+            ' With no page read, a fresh blank one is left to draw on.
+            If pages.Count = 0 Then newFile(True)
         End Try
     End Sub
 

@@ -79,6 +79,10 @@ Public Class FileTests
                                                      End Sub))
         f.miFileOpen.PerformClick()
         Assert.Equal("MessageBoxForm", message)
+        ' A blank page is left, and drawing on it works.
+        Assert.Equal(1, GetField(f, "pages").Count)
+        Drag(f.panelMain, New Point(10, 20), New Point(30, 40))
+        Assert.Equal(1, Marks(f).Count)
         f.Dispose()
     End Sub
 
