@@ -545,63 +545,42 @@ Module equationDraw
             'find the token's vCenter!
             vCenter = betterMeasureString("a", font).Height / 2
 
-            'if the value is garbage (a function), don't measure the string. else, do.
-            Dim math As String = "()+-*/1234567890="
-            ' Each character is measured once; the inner loop over the math characters only picks
-            ' the style. Bold comes first. Math characters, or any character in a notItalic token,
-            ' use the token's own font. Anything else is measured in italic once the last math
-            ' character has been checked. Widths add up, while the height keeps the tallest
-            ' character.
-            Dim i As Integer
-            Dim b As Integer
-
             'reset size
             size.Width = 0
             size.Height = 0
 
-            For i = 0 To value.Length - 1
-                For b = 0 To math.Length - 1
-                    'if the character is bold, switch bold
-                    If value(i) = "ແ" Then
-                        ' bold is a module-level field, so a toggle carries into later characters,
-                        ' later tokens and later measurements until another marker flips it back.
-                        ' The marker itself adds no width.
-                        bold = Not bold
-                        Exit For
-                    End If
-
-                    If bold Then
-                        Using boldFont As New Font(font.FontFamily, font.Size, FontStyle.Bold, font.Unit)
-                            size.Width += betterMeasureString(value(i), boldFont).Width
-                            If size.Height < betterMeasureString(value(i), boldFont).Height Then
-                                size.Height = betterMeasureString(value(i), boldFont).Height
-                            End If
-                        End Using
-
-                        Exit For
-                    End If
-
-                    If (value(i) = math(b)) Or notItalic Then
-                        size.Width += betterMeasureString(value(i), font).Width
-                        If size.Height < betterMeasureString(value(i), font).Height Then
-                            size.Height = betterMeasureString(value(i), font).Height
-                        End If
-                        Exit For
-                    End If
-
-                    If b = math.Length - 1 Then
-                        Using italicFont As New Font(font.FontFamily, font.Size, FontStyle.Italic, font.Unit)
-                            size.Width += betterMeasureString(value(i), italicFont).Width
-                            If size.Height < betterMeasureString(value(i), italicFont).Height Then
-                                size.Height = betterMeasureString(value(i), italicFont).Height
-                            End If
-                        End Using
-
-                    End If
-
-                Next
+            ' Widths add up, while the height keeps the tallest character. The marker itself adds no
+            ' width.
+            For i As Integer = 0 To value.Length - 1
+                Dim charFont As Font = characterFont(value(i))
+                If charFont IsNot Nothing Then
+                    Dim charSize As SizeF = betterMeasureString(value(i), charFont)
+                    size.Width += charSize.Width
+                    If size.Height < charSize.Height Then size.Height = charSize.Height
+                    If charFont IsNot font Then charFont.Dispose()
+                End If
             Next
         End Sub
+
+        ''' <summary>
+        ''' The font one character is measured and drawn in. The bold marker "ແ" switches bold and
+        ''' gives Nothing. bold is a module-level field, so a toggle carries into later characters,
+        ''' later tokens and later measurements until another marker flips it back. Bold comes first.
+        ''' Math characters, or any character in a notItalic token, use the token's own font.
+        ''' Anything else is italic. Bold and italic fonts are new, for the caller to dispose.
+        ''' </summary>
+        Private Function characterFont(ByVal c As Char) As Font
+            If c = "ແ" Then
+                bold = Not bold
+                Return Nothing
+            ElseIf bold Then
+                Return New Font(font.FontFamily, font.Size, FontStyle.Bold, font.Unit)
+            ElseIf "()+-*/1234567890=".Contains(c) Or notItalic Then
+                Return font
+            Else
+                Return New Font(font.FontFamily, font.Size, FontStyle.Italic, font.Unit)
+            End If
+        End Function
 
         Private Sub position()
             'does different things according to the type of token
@@ -850,37 +829,15 @@ Module equationDraw
         ''' Draws each character where measureText measured it, in the same font and style.
         ''' </summary>
         Private Sub drawText(ByVal location As PointF)
-            Dim math As String = "()+-*/1234567890="
             Dim x As Single = location.X
 
             For i As Integer = 0 To value.Length - 1
-                For b As Integer = 0 To math.Length - 1
-                    If value(i) = "ແ" Then
-                        bold = Not bold
-                        Exit For
-                    End If
-
-                    If bold Then
-                        Using boldFont As New Font(font.FontFamily, font.Size, FontStyle.Bold, font.Unit)
-                            betterDrawString(value(i), boldFont, New PointF(x, location.Y))
-                            x += betterMeasureString(value(i), boldFont).Width
-                        End Using
-                        Exit For
-                    End If
-
-                    If (value(i) = math(b)) Or notItalic Then
-                        betterDrawString(value(i), font, New PointF(x, location.Y))
-                        x += betterMeasureString(value(i), font).Width
-                        Exit For
-                    End If
-
-                    If b = math.Length - 1 Then
-                        Using italicFont As New Font(font.FontFamily, font.Size, FontStyle.Italic, font.Unit)
-                            betterDrawString(value(i), italicFont, New PointF(x, location.Y))
-                            x += betterMeasureString(value(i), italicFont).Width
-                        End Using
-                    End If
-                Next
+                Dim charFont As Font = characterFont(value(i))
+                If charFont IsNot Nothing Then
+                    betterDrawString(value(i), charFont, New PointF(x, location.Y))
+                    x += betterMeasureString(value(i), charFont).Width
+                    If charFont IsNot font Then charFont.Dispose()
+                End If
             Next
         End Sub
 
