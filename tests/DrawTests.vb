@@ -2,7 +2,6 @@ Public Class DrawTests
     <Fact>
     Sub DraggingDrawsAStrokeInTheCurrentColourAndWidth()
         Dim f = StartMainForm()
-        Dim before = CType(GetField(f, "currPage").thumbnail, Bitmap).GetPixel(50, 30)
         f.tsBtnRed.PerformClick()
         f.tsBtnWidthLarge.PerformClick()
         Drag(f.panelMain, New Point(20, 30), New Point(300, 30), New Point(400, 30))

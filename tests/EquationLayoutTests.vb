@@ -65,9 +65,8 @@ Public Class EquationLayoutTests
             Assert.InRange(shown.Width, 1, size.Width + 1)
             Assert.InRange(shown.Height, 1, size.Height + 1)
             Assert.True(shown.Width >= size.Width - 1 OrElse shown.Height >= size.Height - 1)
-            Dim ink = Function(b As Bitmap) Enumerable.Range(0, b.Width).Sum(Function(px) Enumerable.Range(0, b.Height).Count(Function(py) b.GetPixel(px, py).A > 0))
-            Assert.True(ink(hidden) > 0)
-            Assert.True(ink(shown) > ink(hidden))
+            Assert.True(Ink(hidden, New Rectangle(Point.Empty, hidden.Size)) > 0)
+            Assert.True(Ink(shown, New Rectangle(Point.Empty, shown.Size)) > Ink(hidden, New Rectangle(Point.Empty, hidden.Size)))
         End Using
     End Sub
 End Class

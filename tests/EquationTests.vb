@@ -61,7 +61,7 @@ Public Class EquationTests
         ' The stored picture draws.
         Using bmp As New Bitmap(f.panelMain.Width, f.panelMain.Height), g = Graphics.FromImage(bmp)
             CallPrivate(f, "itemDraw", g, item)
-            Assert.Contains(Enumerable.Range(37, item.size.Width).SelectMany(Function(x) Enumerable.Range(27, item.size.Height).Select(Function(y) bmp.GetPixel(x, y).A)), Function(a) a > 0)
+            Assert.True(Ink(bmp, New Rectangle(item.location, item.size)) > 0)
         End Using
         f.Dispose()
     End Sub

@@ -91,6 +91,11 @@ Module Helpers
         Raise(ctrl, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0))
     End Sub
 
+    ''' <summary>How many pixels of rect are not fully transparent.</summary>
+    Function Ink(ByVal bmp As Bitmap, ByVal rect As Rectangle) As Integer
+        Return Enumerable.Range(rect.Left, rect.Width).Sum(Function(x) Enumerable.Range(rect.Top, rect.Height).Count(Function(y) bmp.GetPixel(x, y).A > 0))
+    End Function
+
     Function Marks(ByVal f As formMain) As IList
         Return GetField(f, "currPage").marks
     End Function

@@ -37,7 +37,7 @@ Public Class TextTests
         ' The text item draws on the page.
         Using bmp As New Bitmap(f.panelMain.Width, f.panelMain.Height), g = Graphics.FromImage(bmp)
             CallPrivate(f, "itemDraw", g, Items(f)(0))
-            Assert.Contains(Enumerable.Range(100, 200).SelectMany(Function(x) Enumerable.Range(80, 60).Select(Function(y) bmp.GetPixel(x, y).A)), Function(a) a > 0)
+            Assert.True(Ink(bmp, New Rectangle(100, 80, 200, 60)) > 0)
         End Using
         f.Dispose()
     End Sub
