@@ -440,7 +440,12 @@ Partial Public Class formMain
 
     ' when the user clicks on the text editor, change the color/font selector to the clicked color/font
     Private Sub rTxtTextbox_SelectionChanged()
-        currPen.Color = rtxtTextTextbox.SelectionColor
+        ' Mono's SelectionColor throws on the line a Return makes after styled text; the pen then keeps its colour.
+        Try
+            currPen.Color = rtxtTextTextbox.SelectionColor
+        Catch ex As NullReferenceException
+            Return
+        End Try
         changeColor()
     End Sub
 

@@ -83,4 +83,21 @@ Public Class TextTests
         f.miTextFont.PerformClick()
         f.Dispose()
     End Sub
+
+    <Fact>
+    Sub ReturnAfterBoldMakesANewLine()
+        Dim f = StartMainForm()
+        f.miInsertText.PerformClick()
+        Click(f.panelMain, New Point(100, 80))
+        Dim box As RichTextBox = GetField(f, "rtxtTextTextbox")
+        box.Text = "Hello board"
+        box.Select(6, 5)
+        f.tsBtnTextBold.PerformClick()
+        ' End and Return reach the box's window procedure as Mono's input delivers them.
+        CallPrivate(box, "WndProc", Message.Create(box.Handle, &H100, New IntPtr(Keys.End), IntPtr.Zero))
+        CallPrivate(box, "WndProc", Message.Create(box.Handle, &H102, New IntPtr(13), IntPtr.Zero))
+        Assert.Equal(2, box.Lines.Length)
+        Assert.True(f.Visible)
+        f.Dispose()
+    End Sub
 End Class
