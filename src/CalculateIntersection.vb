@@ -47,7 +47,9 @@ Module CalculateIntersection
                     ' Crossing from outside to inside: the current piece is cut so it ends at this
                     ' first inside point, and the rest of the stroke becomes a new piece.
                     If firstPoint = False AndAlso reg.IsVisible(pt) Then
-                        Dim q2 As Integer = qq(qq.Count - 1).IndexOf(currPts(i))
+                        ' The piece always ends with currPts(i + 1) onwards, so currPts(i) is found by
+                        ' counting from the end; a search could stop at an earlier copy of the point.
+                        Dim q2 As Integer = qq(qq.Count - 1).Count - currPts.Count + i
                         If q2 = -1 Then q2 = 0
                         qq(qq.Count - 1).Insert(q2 + 1, pt)
                         Dim ggl As List(Of Point) = qq(qq.Count - 1).GetRange(q2 + 1, qq(qq.Count - 1).Count - q2 - 1)
@@ -56,7 +58,7 @@ Module CalculateIntersection
                         firstPoint = True
 
                     ElseIf firstPoint = True AndAlso reg.IsVisible(pt) = False Then
-                        Dim q3 As Integer = qq(qq.Count - 1).IndexOf(currPts(i + 1))
+                        Dim q3 As Integer = qq(qq.Count - 1).Count - currPts.Count + i + 1
                         If q3 = -1 Then q3 = 0
                         qq(qq.Count - 1).RemoveRange(0, q3)
                         qq(qq.Count - 1).Insert(0, pt)

@@ -67,7 +67,8 @@ Partial Public Class formMain
         pageRecalculateNumbers()
         pageRearrangeThumbs()
 
-        pageSwitch(If(pages.Count - 1 >= currPage.number + 1, currPage.number + 1, Math.Max(0, currPage.number - 1)))
+        ' The next page has moved up into the deleted page's number.
+        pageSwitch(If(pages.Count - 1 >= currPage.number, currPage.number, Math.Max(0, currPage.number - 1)))
 
         ' When the last page was deleted, pageSwitch exits without changing currPage, and
         ' pageCreate then sees an empty list and adds a fresh page instead of copying.

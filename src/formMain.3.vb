@@ -304,6 +304,7 @@ Partial Public Class formMain
             eraserCurve = New Drawing2D.GraphicsPath
             eraserCurve.AddEllipse(CSng(pointBuffer(i).X - eraserSize / 2), CSng(pointBuffer(i).Y - eraserSize / 2), eraserSize, eraserSize)
             eraserRegion.Union(eraserCurve)
+            eraserCurve.Dispose()
             If i > 0 Then
                 eraserCurve = New Drawing2D.GraphicsPath
                 ' This angle points across the segment, not along it. For a move from (0,0) to
@@ -317,6 +318,7 @@ Partial Public Class formMain
                                                      New PointF(pointBuffer(i).X - xOffset, pointBuffer(i).Y - yOffset),
                                                      New PointF(pointBuffer(i - 1).X - xOffset, pointBuffer(i - 1).Y - yOffset)})
                 eraserRegion.Union(eraserCurve)
+                eraserCurve.Dispose()
             End If
         Next
 
@@ -348,6 +350,7 @@ Partial Public Class formMain
             End With
             i += 1
         End While
+        eraserRegion.Dispose()
     End Sub
 
     Private Sub circleErase()
@@ -503,10 +506,10 @@ Partial Public Class formMain
             Select Case MessageBox.Show("Do you want to save changes?",
                                         "Whiteboard Notepad",
                                         MessageBoxButtons.YesNoCancel)
-                ' True lets the caller continue; only Cancel returns False.
+                ' True lets the caller continue; Cancel, or a Save As that was cancelled, returns False.
                 Case vbYes
                     miFileSaveAs.PerformClick()
-                    Return True
+                    Return saved
                 Case vbNo
                     Return True
                 Case vbCancel
@@ -599,7 +602,8 @@ Partial Public Class formMain
         ' is still set.
         textEditing = False
         If render Then textRender()
-        mode = modes.drawing
+        ' Leaving text mode returns to drawing; a mode chosen through changeMode is kept.
+        If mode = modes.text Then mode = modes.drawing
         changeMode()
         changeWidth()
         rtxtText.Visible = False

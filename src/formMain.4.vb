@@ -92,7 +92,7 @@ Partial Public Class formMain
                 ' The 14 px is 7 px of frame on each side. Rendering adds the same 7 back to find
                 ' the picture's own position.
                 picInsertBox.Size = bmp.Size + New Size(14, 14)
-                picInsertBox.Location = New Point(0, currScrollPos)
+                picInsertBox.Location = New Point(0, 0)
             End Using
             picInsShow()
             Return True
@@ -147,7 +147,7 @@ Partial Public Class formMain
         changeMode()
         ' set size and location
         equInsertBox.Size = New Size(300, 100) + New Size(14, 14)
-        equInsertBox.Location = New Point(0, currScrollPos)
+        equInsertBox.Location = New Point(0, 0)
         ' set contents
         Try
             ' The preview is drawn at 1000x1000 and scaled down into the box by StretchImage.
@@ -797,7 +797,7 @@ Partial Public Class formMain
             ' The clipboard image is copied into a new Bitmap.
             picInsPicturebox.Image = New Bitmap(Clipboard.GetImage)
             picInsertBox.Size = picInsPicturebox.Image.Size + New Size(14, 14)
-            picInsertBox.Location = New Point(0, currScrollPos)
+            picInsertBox.Location = New Point(0, 0)
             picInsShow()
         End If
     End Sub

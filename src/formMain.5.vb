@@ -45,6 +45,7 @@ Partial Public Class formMain
             rtxtTextTextbox.Text = rtxtTextTextbox.Text.Insert(insertionPoint, insertForm.charsToInsert)
             rtxtTextTextbox.SelectionStart = insertionPoint + insertForm.charsToInsert.Length  'some symbols are more than one character long
         End If
+        insertForm.Dispose()
     End Sub
 
     Private Sub rtxtTextTextbox_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rtxtTextTextbox.SelectionChanged

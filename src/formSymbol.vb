@@ -88,6 +88,8 @@ Public Class formSymbol
     Private Function coordsToIndex(ByVal x As Integer, ByVal y As Integer) As Integer
         Dim rowIndex As Integer = y \ charSize
         Dim columnIndex As Integer = x \ charSize
+        ' The strip right of the last whole column holds no symbol.
+        If columnIndex >= panelMain.Width \ charSize Then Return -1
         Dim index As Integer = rowIndex * (panelMain.Width \ charSize) + columnIndex
 
         ' Returns -1 past the end of the list, so clicks on empty cells add nothing.

@@ -148,9 +148,11 @@ Public Class resizeable
 
         MyBase.OnPaint(e)
 
-        Using g As Graphics = e.Graphics
+        ' The paint event owns e.Graphics; only the brush made here is disposed.
+        Using hatch As New HatchBrush(HatchStyle.LightDownwardDiagonal, Color.Gray, Color.White)
+            Dim g As Graphics = e.Graphics
             g.Clear(Color.White)
-            g.FillRectangle(New HatchBrush(HatchStyle.LightDownwardDiagonal, Color.Gray, Color.White), 0, 0, Width - 1, Height - 1)
+            g.FillRectangle(hatch, 0, 0, Width - 1, Height - 1)
 
             Dim diam As Integer = 6
             ' The right and bottom handles end at Width - 2 and Height - 2, so they stay inside

@@ -58,5 +58,14 @@ Public Class EraseTests
         pieces = CalculateIntersection.calculateIntersections(New List(Of Point) From {New Point(0, 100), New Point(300, 100)}, reg, 1)
         Assert.Equal(1, pieces.Count)
         Assert.Equal(2, pieces(0).Count)
+        ' A point the stroke passes twice is cut at its second pass, keeping the points before it.
+        pieces = CalculateIntersection.calculateIntersections(New List(Of Point) From {New Point(50, 10), New Point(0, 10), New Point(50, 10), New Point(300, 10)}, reg, 1)
+        Assert.Equal(New Point(0, 10), pieces(0)(1))
+        ' Leaving a U-shaped region towards a point already passed drops the points inside.
+        Dim u As New Region(New Rectangle(100, 0, 30, 100))
+        u.Union(New Rectangle(100, 70, 100, 30))
+        u.Union(New Rectangle(170, 0, 30, 100))
+        pieces = CalculateIntersection.calculateIntersections(New List(Of Point) From {New Point(0, 10), New Point(115, 10), New Point(115, 85), New Point(185, 85), New Point(185, 10), New Point(115, 10), New Point(0, 10)}, u, 1)
+        Assert.Equal(2, pieces(1).Count)
     End Sub
 End Class

@@ -102,6 +102,13 @@ Public Class FileTests
         AnswerNextDialog(DialogResult.Cancel)
         f.miFileExit.PerformClick()
         Assert.True(f.Visible)
+        ' Yes, then cancelling Save As, keeps the window open.
+        WhenDialogOpens(Sub(d)
+                            d.DialogResult = DialogResult.Yes
+                            WhenDialogOpens(Sub(s) s.DialogResult = DialogResult.Cancel)
+                        End Sub)
+        f.Close()
+        Assert.True(f.Visible)
         ' Yes saves through Save As before going on.
         Dim path = TempFile("wbn-test-asked.wbn")
         WhenDialogOpens(Sub(d)

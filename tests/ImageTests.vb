@@ -13,10 +13,14 @@ Public Class ImageTests
     <Fact>
     Sub PictureFromFileIsFramedMovedResizedAndPutOnThePage()
         Dim f = StartMainForm()
+        ' The view is scrolled down, and the frame still opens at its top.
+        f.tsAddSpace.PerformClick()
+        Dim scroll As Integer = GetField(f, "currScrollPos")
         AnswerFileDialog(PictureFile())
         f.miInsertImage.PerformClick()
         Assert.True(f.picInsertBox.Visible)
         Assert.Equal(New Size(74, 54), f.picInsertBox.Size)
+        Assert.Equal(Point.Empty, f.picInsertBox.Location)
         ' Dragged by the picture, resized by the bottom-right handle.
         Dim pic As PictureBox = GetField(f, "picInsPicturebox")
         Drag(pic, New Point(10, 10), New Point(60, 40))
@@ -28,7 +32,7 @@ Public Class ImageTests
         Assert.False(f.picInsertBox.Visible)
         Assert.Equal(1, Items(f).Count)
         Dim item = Items(f)(0)
-        Assert.Equal(New Point(57, 37), item.location)
+        Assert.Equal(New Point(57, 37 + scroll), item.location)
         Assert.Equal(pic.Size, item.size)
         Using bmp As New Bitmap(New MemoryStream(CType(item.data, Byte())))
             Assert.Equal(Color.Green.ToArgb, bmp.GetPixel(30, 20).ToArgb)
