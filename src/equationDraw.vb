@@ -63,7 +63,7 @@ Module equationDraw
             ' and drawing are worked out. Each type gives its subTokens fixed roles, and location
             ' is relative to the parent's top-left corner.
             Me.font = font
-            Me.notItalic = False
+            Me.notItalic = notItalic
             ' The child list is always new. A passed list has its entries copied in, so the
             ' caller's list is not shared, though the tokens in it are.
             Me.subTokens = New List(Of token)
@@ -790,6 +790,7 @@ Module equationDraw
 
             'draws the line
             g.DrawLine(pen, location.X, vCenter + location.Y, size.Width + location.X, vCenter + location.Y)
+            pen.Dispose()
 
         End Sub
 
@@ -822,6 +823,7 @@ Module equationDraw
                 ' Skipped when the radicand is no taller than the bar is thick.
                 g.DrawLine(tempPen, location.X + subTokens.Item(2).size.Width * 99 / 101, subTokens.Item(2).location.Y + location.Y, location.X + size.Width, subTokens.Item(2).location.Y + location.Y)
             End If
+            tempPen.Dispose()
 
         End Sub
 
@@ -1209,7 +1211,8 @@ Module equationDraw
                     Return True
                 End If
 
-                If Not currToken.value.IndexOf(operators(k).Substring(beginLoc + 1)) = -1 Then
+                ' Only text is spaced out; a command keeps its type and its parts are parsed on their own.
+                If currToken.type = "text" AndAlso Not currToken.value.IndexOf(operators(k).Substring(beginLoc + 1)) = -1 Then
                     currToken.value = currToken.value.Substring(0, currToken.value.IndexOf(operators(k).Substring(beginLoc + 1))) + "Ͽ" + operators(k).Substring(beginLoc + 1) + "Ͽ" + currToken.value.Substring(currToken.value.IndexOf(operators(k).Substring(beginLoc + 1)) + 1)
                     currToken.type = "text"
                     currToken.notItalic = True
@@ -1311,14 +1314,16 @@ Module equationDraw
     Private Sub bar(ByVal currToken As token, ByVal mainToken As token)
         ' Puts a bar over the first non-space character after the command. Child 0 becomes that
         ' character and child 1 the bar glyph, and the character is cut from the token it came
-        ' from. A non-blank token has to follow somewhere in mainToken.
+        ' from. With no non-blank token after it, the bar goes over a placeholder.
         Dim locateNext As Integer
 
         'finds a non-whitespace token to add the bar to
         locateNext = mainToken.subTokens.IndexOf(currToken) + 1
-        While mainToken.subTokens(locateNext).value.Replace(" ", "").Length = 0
+        While locateNext < mainToken.subTokens.Count AndAlso mainToken.subTokens(locateNext).value.Replace(" ", "").Length = 0
             locateNext = locateNext + 1
         End While
+        ' With nothing after the command, it goes over a placeholder.
+        If locateNext = mainToken.subTokens.Count Then mainToken.subTokens.Add(New token("text", "Ͽ", currToken.font))
 
         'the token being acted upon
         currToken.subTokens.Add(New token("text", mainToken.subTokens.Item(locateNext).value.Replace(" ", "").Substring(0, 1), currToken.font))
@@ -1391,9 +1396,11 @@ Module equationDraw
 
         'finds a non-whitespace token to add the bar to
         locateNext = mainToken.subTokens.IndexOf(currToken) + 1
-        While mainToken.subTokens(locateNext).value.Replace(" ", "").Length = 0
+        While locateNext < mainToken.subTokens.Count AndAlso mainToken.subTokens(locateNext).value.Replace(" ", "").Length = 0
             locateNext = locateNext + 1
         End While
+        ' With nothing after the command, it goes over a placeholder.
+        If locateNext = mainToken.subTokens.Count Then mainToken.subTokens.Add(New token("text", "Ͽ", currToken.font))
 
         'the token being acted upon
         currToken.subTokens.Add(New token("text", mainToken.subTokens.Item(locateNext).value.Replace(" ", "").Substring(0, 1), currToken.font))
@@ -1437,9 +1444,9 @@ Module equationDraw
             'finds the location of the right function
             locateNext = mainToken.subTokens.IndexOf(currToken)
 
-            ' left and right tokens are counted from the start of the list. rightPosition is the
-            ' first index at which the two counts are equal.
-            For i As Integer = 0 To mainToken.subTokens.Count - 1
+            ' left and right tokens are counted from this left on. rightPosition is the first index
+            ' at which the two counts are equal.
+            For i As Integer = locateNext To mainToken.subTokens.Count - 1
                 If mainToken.subTokens(i).type.ToLower() = "left" Then
                     leftCount = leftCount + 1
                 End If
@@ -1543,11 +1550,11 @@ Module equationDraw
     ''' <summary>
     ''' Cuts the value at its first "{" and reads three consecutive braced groups: base, upper and
     ''' lower. Each start skips the earlier contents plus two braces each, so for "{x}{a}{b}" the
-    ''' groups start at 0, 3 and 6. Without a "{", IndexOf gives -1 and Substring rejects it.
+    ''' groups start at 0, 3 and 6. Without a "{", all three groups are empty.
     ''' </summary>
     Private Sub limits(ByVal currToken As token)
         'remove the limits portion of the equation
-        currToken.value = currToken.value.Substring(currToken.value.IndexOf("{"))
+        currToken.value = If(currToken.value.Contains("{"), currToken.value.Substring(currToken.value.IndexOf("{")), "")
         'adds the limit portion onto the token
         currToken.subTokens.Add(New token("text", parseParenthesis(currToken.value, 0, "{", "}"), currToken.font))
         currToken.subTokens.Add(New token("power", parseParenthesis(currToken.value, currToken.subTokens(0).value.Length + 2, "{", "}"), currToken.font))
@@ -1802,7 +1809,8 @@ Module equationDraw
         ' first opening character and its matching close, or "" if a close comes before any
         ' opening. Unclosed input returns everything after the opening. Examples: "{a{b}}c" gives
         ' "a{b}" and "{ab" gives "ab".
-        str = str.Substring(startIndex)
+        ' A start past the end searches nothing.
+        str = str.Substring(Math.Min(startIndex, str.Length))
         Dim begLoc As Integer
 
         'keeps track of the loop sequence - if you encounter a "{" count goes up one. "}" decreases the count
@@ -1852,7 +1860,7 @@ Module equationDraw
                 If tempBegin = -1 Then tempBegin = index
             ElseIf str(index) = "}" Or str(index) = "]" Then
                 endBracketCount = endBracketCount + 1
-                If tempEnd = -1 Then tempEnd = index
+                tempEnd = index
             End If
             If beginBracketCount = endBracketCount And Not beginBracketCount * endBracketCount = 0 Then
                 ' index moves back by the number of removed characters, so scanning resumes right
@@ -2024,26 +2032,27 @@ Module equationDraw
 
     'used in the userItrf module to draw shitttry
     Public Function drawToken(ByVal currToken As token, ByVal currSize As Integer, ByVal passPen As Pen) As Bitmap
+        currPen = passPen
 
         'set the drawing font size so drawn string won't be crappy
         currToken.font = New Font(currToken.font.FontFamily, 100, currToken.font.Style, GraphicsUnit.Pixel)
         ' Measuring first at a fixed 100 px gives a width to scale from. The second font size is
         ' chosen so the laid-out width equals currSize: 400 wide at 100 px with currSize 200 gives
-        ' 100 * 200 / 400 = 50 px. A token that measures zero wide gives a non-finite size here.
+        ' 100 * 200 / 400 = 50 px. A token that measures zero wide keeps the 100 px font.
         currToken.measureToken()
 
         'sets the token at the proper font size
-        currToken.font = New Font(currToken.font.FontFamily, currToken.font.Size * currSize / currToken.size.Width, currToken.font.Style, GraphicsUnit.Pixel)
+        If currToken.size.Width > 0 Then currToken.font = New Font(currToken.font.FontFamily, currToken.font.Size * currSize / currToken.size.Width, currToken.font.Style, GraphicsUnit.Pixel)
 
         'sets the size of the static image so you can call the drawString function
         currToken.Layout()
 
         'draws the token
-        Dim drawnImage As New Bitmap(currSize, CInt(currToken.size.Height))
-        ' All draw calls write through the module-level g, so this bitmap receives every later
-        ' drawing until drawToken runs again.
+        Dim drawnImage As New Bitmap(currSize, Math.Max(1, CInt(currToken.size.Height)))
+        ' All draw calls write through the module-level g, which is disposed once the token is drawn.
         g = Graphics.FromImage(drawnImage)
         currToken.draw(New PointF(0, 0))
+        g.Dispose()
 
         Return drawnImage
 
@@ -2065,7 +2074,8 @@ Module equationDraw
         root.setFontSizeForAllChildren(root.font)
         root.measureToken()
         Dim scale As Single = Math.Min(size.Width / root.size.Width, size.Height / root.size.Height)
-        root.font = New Font(root.font.FontFamily, root.font.Size * scale, GraphicsUnit.Pixel)
+        ' An equation that measures zero wide keeps the 100 px font.
+        If root.size.Width > 0 Then root.font = New Font(root.font.FontFamily, root.font.Size * scale, GraphicsUnit.Pixel)
 
         bold = boldFace
         root.Layout()

@@ -177,7 +177,10 @@ Public Class formInsertEquation
                 b = New Bitmap(PictureBox1.Width, PictureBox1.Height)
                 g = Graphics.FromImage(b)
                 g.DrawImage(img, CInt((b.Width - img.Width) / 2), CInt((b.Height - img.Height) / 2))
+                g.Dispose()
+                Dim shown As Image = PictureBox1.Image
                 PictureBox1.Image = b
+                If shown IsNot Nothing Then shown.Dispose()
             Finally
                 If img IsNot Nothing Then
                     DirectCast(img, IDisposable).Dispose()
@@ -551,9 +554,12 @@ Public Class formInsertEquation
             If currIndex <> 0 Then
                 Dim k As Integer = 0
                 Do While k < enclose.Count
-                    If enclose(k).startIndex = currIndex Then
+                    ' A group with no command before it (source -1) has nothing to remove.
+                    If enclose(k).startIndex = currIndex AndAlso enclose(k).source <> -1 Then
                         Dim maybeIndex As Integer = enclose(k).source
                         equation.RemoveAt(maybeIndex)
+                        ' The command came before the cursor's segment, which moves down one.
+                        currIndex -= 1
                         Dim g As Integer = 0
                         Do While g < enclose.Count
                             If enclose(g).source = maybeIndex Then
@@ -643,7 +649,7 @@ Public Class formInsertEquation
                             Exit For
                         End If
 
-                        If moveTextCursor = True And index + 1 <= currIndex Then
+                        If moveTextCursor = True And index + 1 = currIndex Then
                             textCursor += equation(index).Length
                         End If
                         equation(index) += equation(index + 1)
@@ -669,9 +675,9 @@ Public Class formInsertEquation
                     End If
                 Next
             Else
-                If moveTextCursor = True And index + 1 <= currIndex Then
-                    chars = equation(index).Length - chars
-                    textCursor += equation(index).Length - chars
+                ' Only the cursor's own segment joining the one before it moves the cursor.
+                If moveTextCursor = True And index + 1 = currIndex Then
+                    textCursor += equation(index).Length
                 End If
                 equation(index) += equation(index + 1)
                 equation.RemoveAt(index + 1)
@@ -771,9 +777,8 @@ Public Class formInsertEquation
         Loop
 
 
-        If lastPlace <> str.Length - 1 Then
-            array.Add(str.Substring(lastPlace))
-        End If
+        ' The rest after the last cut is always a piece, even when empty or one character long.
+        array.Add(str.Substring(lastPlace))
 
         ' Drops the empty piece left between two adjacent groups such as "}{" or "]{".
         place = 0
@@ -907,8 +912,8 @@ Public Class formInsertEquation
             ' instead.
             Case Keys.Back
                 'e.KeyChar needs to be handled elsewhere so that it isnt annoying
-            Case 3, 22, 23
-                'nothing (Ctrl+C and Ctrl+V are handled in KeyDown)
+            Case 3, 13, 22, 23, 27
+                'nothing (Ctrl+C and Ctrl+V are handled in KeyDown; Enter and Escape add no character)
             Case Else
                 equation(currIndex) = equation(currIndex).Substring(0, textCursor) + e.KeyChar.ToString + equation(currIndex).Substring(textCursor)
                 textCursor += e.KeyChar.ToString.Length

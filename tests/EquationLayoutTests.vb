@@ -21,6 +21,12 @@ Public Class EquationLayoutTests
         ' Relation signs get a space either side, written once, whether typed or named.
         Assert.Equal("aϿ≤Ͽb", Parse("a≤b").subTokens(0).value)
         Assert.Equal("Ͽ≤Ͽ", Parse("\leq").subTokens(0).value)
+        ' A relation sign inside a command's part leaves the command whole.
+        Assert.Equal("fract", Parse("\fract{a≤b}{c}").subTokens(0).type)
+        ' Commands as they stand while typed by hand still draw.
+        For Each typed In {"a\left(b\right)c", "\limits", "\limits{x}", "x\bar", "\hat"}
+            equationDraw.EqToImage(typed, New Size(300, 100), Pens.Black, "Times New Roman", False, True).Dispose()
+        Next
         ' Every symbol of the symbol dialog's list has a command.
         Dim known = String.Concat(equationDraw.names.Concat(equationDraw.operators).Select(Function(n) n.Substring(n.IndexOf(" ") + 1)))
         For Each c In "∅∏∑√∝∞∠∧∨∪∫∴∼≅≈≠≡≤≥⊥⋅ΑΒΓΔΕΖΗΘΙΚΛΜΝΞΟΠΡΣΤΥΦΧΨΩαβγδεζηθικλμνξοπρςστυφχψω←↑→↓↔"
