@@ -611,10 +611,17 @@ Partial Public Class formMain
 
     Private Sub textRender()
         Dim enc As New Text.UTF8Encoding
+        ' Mono's Rtf writes a character above 255 as \' and four hex digits, which no RTF reader
+        ' takes back, and after an escaped brace or backslash it doubles the backslash of such
+        ' escapes. Each escape of a character above 127 becomes \u and its code.
+        Dim rtf As String = rtxtTextTextbox.Rtf
+        For Each c As Char In rtxtTextTextbox.Text.Distinct()
+            If AscW(c) > 127 Then rtf = System.Text.RegularExpressions.Regex.Replace(rtf, "\\?\\'" & Hex(AscW(c)), "\u" & AscW(c) & "?")
+        Next
         ' Adding currScrollPos stores the text in page coordinates, matching how itemDraw
         ' subtracts it.
         currPage.items.Add(New item(item.types.text,
-                                    enc.GetBytes(rtxtTextTextbox.Rtf),
+                                    enc.GetBytes(rtf),
                                     New Rectangle(rtxtText.Location.X + 7 + 1,
                                                   rtxtText.Location.Y -
                                                     CInt(0.3076 * rtxtTextTextbox.Font.SizeInPoints - 0.9643) * 0 + currScrollPos + 7,

@@ -17,7 +17,8 @@ Public Class richTextDraw
     Private colorTable As New List(Of Color)
     Private currStr As String = ""
     Private currFont As Integer
-    Private currFontSize As Single
+    ' RTF's default size is 12 pt, for text that never sets \fs.
+    Private currFontSize As Single = 12
     Private currFontStyle As FontStyle
     Private currForeColor As Integer
     Private currBackColor As Integer
@@ -31,6 +32,8 @@ Public Class richTextDraw
 
     Public Function drawRTFString(ByVal inString As String, ByVal graphics As Graphics, ByVal bounds As Rectangle) As Boolean
         rtf = inString
+        ' Each call draws only its own string.
+        tokensToDraw.Clear() : fontTable.Clear() : colorTable.Clear() : groups.Clear()
         ub = rtf.Length - 1
         g = graphics
         Me.bounds = bounds
@@ -45,8 +48,11 @@ Public Class richTextDraw
                     groupKeywordAction()
                     parseKeyword()
                 Case "{"c
+                    ' Text before a brace is flushed first, as before a keyword.
+                    If groups.Count > 0 Then groupKeywordAction()
                     openNewGroup()
                 Case "}"c
+                    groupKeywordAction()
                     closeGroup()
                 Case ";"c
                     groupSemicolonAction()
@@ -68,7 +74,19 @@ Public Class richTextDraw
         Dim kw As String
         Dim numValue As Integer
 
-        Dim m As Match = Regex.Match(rtf.Substring(index), "[A-Za-z]+[0-9-]*")
+        ' A control symbol is the backslash and one other character: an escaped brace or
+        ' backslash is text, \'hh is one character of code page 1252, and others such as \* are
+        ' skipped. Next then resumes after it.
+        If Not Char.IsLetter(rtf(index)) Then
+            If "{}\".Contains(rtf(index)) Then currStr += rtf(index)
+            If rtf(index) = "'"c Then
+                currStr += Text.Encoding.GetEncoding(1252).GetString({Convert.ToByte(rtf.Substring(index + 1, 2), 16)})
+                index += 2
+            End If
+            Return ""
+        End If
+
+        Dim m As Match = Regex.Match(rtf.Substring(index), "^[A-Za-z]+[0-9-]*")
         If Not m.Success Then
             Throw New Exception("Keyword Expected")
         End If
@@ -102,8 +120,8 @@ Public Class richTextDraw
 
         ' Next adds one to index. A space delimiter belongs to the keyword and is skipped that
         ' way. Any other character, such as "\", "{" or text, needs the step back so the loop
-        ' reads it.
-        If rtf(index) <> " "c Then
+        ' reads it. After \u, actUnicode has already passed its delimiter and fallback.
+        If rtf(index) <> " "c OrElse kw = "u" Then
             index -= 1      'push the index back by 1 (that's what makes this one of the good parsers!)
         End If
 
@@ -149,6 +167,10 @@ Public Class richTextDraw
                 gactFont("finishFile")
             Case groupTypes.colorTable
                 gactColor("finishFile")
+            Case groupTypes.file
+                ' In body text a semicolon is text.
+                currStr += ";"
+                Exit Sub
             Case Else
 
         End Select
@@ -241,8 +263,14 @@ Public Class richTextDraw
             Case "uc"
                 currUnicodeLength = argument
             Case "u"
-                currStr += Char.ConvertFromUtf32(CInt(argument))
-                index += currUnicodeLength
+                ' The argument is a signed 16-bit code, so code points above 32767 are negative.
+                currStr += ChrW(argument)
+                ' A space delimiter comes first, then currUnicodeLength fallback units, each one
+                ' character or one \'hh escape.
+                If rtf(index) = " "c Then index += 1
+                For unit As Integer = 1 To currUnicodeLength
+                    index += If(rtf(index) = "\"c AndAlso rtf(index + 1) = "'"c, 4, 1)
+                Next
             Case Else
         End Select
     End Sub
@@ -333,7 +361,9 @@ Public Class richTextDraw
             ' baseline.
             loc.Y += maxY(line)
             For Each token As token In line
-                betterDrawStringBaseLine(g, token.str, New Font(fontTable(token.font).Name, token.fontSize, token.fontStyle, GraphicsUnit.Point, CByte(0)), New SolidBrush(colorTable(token.foreColor)), New Point(loc.X, loc.Y))
+                Using font As New Font(fontTable(token.font).Name, token.fontSize, token.fontStyle, GraphicsUnit.Point, CByte(0)), brush As New SolidBrush(colorTable(token.foreColor))
+                    betterDrawStringBaseLine(g, token.str, font, brush, New Point(loc.X, loc.Y))
+                End Using
                 loc.X += token.size.Width
             Next
         Next
@@ -352,7 +382,9 @@ Public Class richTextDraw
 
     Private Sub measureTokens()
         For i As Integer = 0 To tokensToDraw.Count - 1
-            tokensToDraw(i) = New token(tokensToDraw(i), betterMeasureString(tokensToDraw(i).str, New Font(fontTable(tokensToDraw(i).font).Name, tokensToDraw(i).fontSize, tokensToDraw(i).fontStyle)))
+            Using font As New Font(fontTable(tokensToDraw(i).font).Name, tokensToDraw(i).fontSize, tokensToDraw(i).fontStyle)
+                tokensToDraw(i) = New token(tokensToDraw(i), betterMeasureString(tokensToDraw(i).str, font))
+            End Using
         Next
     End Sub
 

@@ -81,7 +81,27 @@ Public Class TextTests
         Assert.Equal("a∏b", box.Text)
         WhenDialogOpens(Sub(d) d.DialogResult = DialogResult.Cancel)
         f.miTextFont.PerformClick()
+        ' The symbol comes back from the RTF kept on the page.
+        f.tsBtnTextOK.PerformClick()
+        Assert.Equal("a∏b", New RichTextBox With {.Rtf = Text.Encoding.UTF8.GetString(Items(f)(0).data)}.Text.TrimEnd())
         f.Dispose()
+    End Sub
+
+    <Fact>
+    Sub RtfTextKeepsEscapesUnicodeAndSemicolons()
+        ' All the text richTextDraw puts on the page, as one string.
+        Dim drawn = Function(body As String)
+                        Dim r As New richTextDraw
+                        Using bmp As New Bitmap(400, 100), g = Graphics.FromImage(bmp)
+                            r.drawRTFString("{\rtf1{\fonttbl{\f0 Arial;}}\fs24 " & body & "}", g, New Rectangle(0, 0, 400, 100))
+                        End Using
+                        Return String.Concat(CType(GetField(r, "tokensToDraw"), IEnumerable).Cast(Of Object)().Select(Function(t) t.str))
+                    End Function
+        Assert.Equal("a;b {x} \ é", drawn("a;b \{x\} \\ \'e9\par"))
+        ' Codes above 32767 are negative; a fallback may be a hex escape.
+        Assert.Equal("Ａ∞b", drawn("\u-223?\u8734\'3fb\par"))
+        ' Text just before the closing brace is drawn too.
+        Assert.Equal("end", drawn("end"))
     End Sub
 
     <Fact>
