@@ -619,7 +619,6 @@ Public Class formInsertEquation
     ''' </summary>
     Private Sub clean(Optional ByVal moveTextCursor As Boolean = False)
         Dim bool As Boolean = True
-        Dim chars As Integer = 0
         Dim index As Integer = 0
 
         Do While index <= equation.Count - 2
