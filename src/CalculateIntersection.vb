@@ -16,18 +16,17 @@ Module CalculateIntersection
         End If
         'start of algorithm
 
-        Dim returnValue2 As New List(Of List(Of Point))
-        Dim rect2 As Rectangle
+        Dim segmentBox As Rectangle
         Dim delta As Size : delta.Width = 0 : delta.Height = 0
         Dim pt1 As Point : pt1.X = 0 : pt1.Y = 0
 
-        Dim qq As New List(Of List(Of Point))
-        qq.Add(New List(Of Point))
+        Dim pieces As New List(Of List(Of Point))
+        pieces.Add(New List(Of Point))
         ' True while the walk along the stroke is inside the region.
-        Dim firstPoint As Boolean = False
+        Dim insideRegion As Boolean = False
         Dim i As Integer = 0
-        If reg.IsVisible(currPts(0)) = True Then firstPoint = True
-        qq(qq.Count - 1).AddRange(currPts)
+        If reg.IsVisible(currPts(0)) = True Then insideRegion = True
+        pieces(pieces.Count - 1).AddRange(currPts)
         While i <= currPts.Count - 2
             delta.Width = Math.Abs(currPts(i).X - currPts(i + 1).X)
             delta.Height = Math.Abs(currPts(i).Y - currPts(i + 1).Y)
@@ -39,30 +38,30 @@ Module CalculateIntersection
             ' The box of the segment is at least 1x1 and is grown by about twice the line width on
             ' every side. Segments whose drawn width reaches the region are then still tested even
             ' when their centre line misses it.
-            rect2 = New Rectangle(pt1, delta) : rect2.Inflate(lineWidth * 2 + 0.5, lineWidth * 2 + 0.5)
+            segmentBox = New Rectangle(pt1, delta) : segmentBox.Inflate(lineWidth * 2 + 0.5, lineWidth * 2 + 0.5)
             ' Only segments whose box touches the region are divided into points, so distant
             ' segments cost one test.
-            If reg.IsVisible(rect2) Then
+            If reg.IsVisible(segmentBox) Then
                 For Each pt In interpolatePoints(currPts(i), currPts(i + 1))
                     ' Crossing from outside to inside: the current piece is cut so it ends at this
                     ' first inside point, and the rest of the stroke becomes a new piece.
-                    If firstPoint = False AndAlso reg.IsVisible(pt) Then
+                    If insideRegion = False AndAlso reg.IsVisible(pt) Then
                         ' The piece always ends with currPts(i + 1) onwards, so currPts(i) is found by
                         ' counting from the end; a search could stop at an earlier copy of the point.
-                        Dim q2 As Integer = qq(qq.Count - 1).Count - currPts.Count + i
-                        If q2 = -1 Then q2 = 0
-                        qq(qq.Count - 1).Insert(q2 + 1, pt)
-                        Dim ggl As List(Of Point) = qq(qq.Count - 1).GetRange(q2 + 1, qq(qq.Count - 1).Count - q2 - 1)
-                        qq.Add(ggl)
-                        qq(qq.Count - 2).RemoveRange(q2 + 2, qq(qq.Count - 1).Count - 1)
-                        firstPoint = True
+                        Dim enterIndex As Integer = pieces(pieces.Count - 1).Count - currPts.Count + i
+                        If enterIndex = -1 Then enterIndex = 0
+                        pieces(pieces.Count - 1).Insert(enterIndex + 1, pt)
+                        Dim rest As List(Of Point) = pieces(pieces.Count - 1).GetRange(enterIndex + 1, pieces(pieces.Count - 1).Count - enterIndex - 1)
+                        pieces.Add(rest)
+                        pieces(pieces.Count - 2).RemoveRange(enterIndex + 2, pieces(pieces.Count - 1).Count - 1)
+                        insideRegion = True
 
-                    ElseIf firstPoint = True AndAlso reg.IsVisible(pt) = False Then
-                        Dim q3 As Integer = qq(qq.Count - 1).Count - currPts.Count + i + 1
-                        If q3 = -1 Then q3 = 0
-                        qq(qq.Count - 1).RemoveRange(0, q3)
-                        qq(qq.Count - 1).Insert(0, pt)
-                        firstPoint = False
+                    ElseIf insideRegion = True AndAlso reg.IsVisible(pt) = False Then
+                        Dim leaveIndex As Integer = pieces(pieces.Count - 1).Count - currPts.Count + i + 1
+                        If leaveIndex = -1 Then leaveIndex = 0
+                        pieces(pieces.Count - 1).RemoveRange(0, leaveIndex)
+                        pieces(pieces.Count - 1).Insert(0, pt)
+                        insideRegion = False
                     End If
                 Next
             End If
@@ -70,12 +69,9 @@ Module CalculateIntersection
         End While
         ' A stroke that ends inside the region leaves its last piece empty rather than removing
         ' it, so callers may get empty lists.
-        If firstPoint = True Then qq(qq.Count - 1).RemoveRange(0, qq(qq.Count - 1).Count) : firstPoint = False
+        If insideRegion = True Then pieces(pieces.Count - 1).RemoveRange(0, pieces(pieces.Count - 1).Count) : insideRegion = False
 
-        For Each q3 In qq
-            returnValue2.Add(q3)
-        Next
-        Return returnValue2
+        Return pieces
     End Function
 
     Private Function interpolate(ByVal pt1 As Point, ByVal pt2 As Point) As Point()

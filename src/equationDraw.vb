@@ -885,9 +885,9 @@ Module equationDraw
         'the token that is returned. Will hold a big parse function
         Dim returnToken As token
 
-        'used to get the bracket possitions in a limits token
-        Dim bPos As Integer = 0
-        Dim begPos As Integer = 0
+        'counts the opening and closing brackets of a command
+        Dim openBrackets As Integer = 0
+        Dim closeBrackets As Integer = 0
 
         'where the last closing bracket ends
         Dim lastWhiteEnd As Integer = 0
@@ -934,22 +934,22 @@ Module equationDraw
                 End If
 
                 'set back locations
-                bPos = 0
-                begPos = 0
+                openBrackets = 0
+                closeBrackets = 0
 
                 'search for the end of the equation
                 For lastLocation = currLocation + 1 To str.Length - 1
                     'keep track of the brackets
                     If str(lastLocation) = "{" Or str(lastLocation) = "[" Then
-                        bPos = bPos + 1
+                        openBrackets = openBrackets + 1
                         'if you see a curly bracket in the loop
                     ElseIf str(lastLocation) = "}" Or str(lastLocation) = "]" Then
-                        begPos = begPos + 1
+                        closeBrackets = closeBrackets + 1
                     End If
                     ' A command ends when its brackets balance and the next non-space character
                     ' does not open another group. So "\fract{a}{b}" stays one token, while
                     ' "\fract{a} x" ends after the first "}".
-                    If bPos = begPos And (bPos * begPos <> 0) And nextCharIgnoringSpaces(str, lastLocation + 1) <> "{" And nextCharIgnoringSpaces(str, lastLocation + 1) <> "[" Then
+                    If openBrackets = closeBrackets And (openBrackets * closeBrackets <> 0) And nextCharIgnoringSpaces(str, lastLocation + 1) <> "{" And nextCharIgnoringSpaces(str, lastLocation + 1) <> "[" Then
                         returnToken.subTokens.Add(New token("temp", str.Substring(beginPosition, lastLocation - beginPosition + 1), passFont))
                         beginPosition = lastLocation + 1
                         Exit For
@@ -974,7 +974,7 @@ Module equationDraw
                     End If
 
                     'outside of brackets a delimiter ends the command
-                    If bPos = begPos Then
+                    If openBrackets = closeBrackets Then
                         ' Outside brackets, a delimiter ends a bare command such as "\pi+x".
                         ' lastLocation steps back one so that scanning resumes on the delimiter
                         ' itself, after currLocation takes it and the loop adds one.
@@ -1776,18 +1776,18 @@ Module equationDraw
         If index >= str.Length Or index < 0 Then
             Return True
         End If
-        Dim loc1 As Integer = 0
-        Dim loc2 As Integer = 0
+        Dim openBrackets As Integer = 0
+        Dim closeBrackets As Integer = 0
         For i As Integer = 0 To str.Length - 1
             If str(i) = "{" Or str(i) = "[" Then
-                loc1 = loc1 + 1
+                openBrackets = openBrackets + 1
             ElseIf str(i) = "}" Or str(i) = "[" Then
-                loc2 = loc2 + 1
+                closeBrackets = closeBrackets + 1
             End If
-            If i = index And loc1 = loc2 Then
+            If i = index And openBrackets = closeBrackets Then
                 Return False
             End If
-            If i = index And loc1 = loc2 Then
+            If i = index And openBrackets = closeBrackets Then
                 Return True
             End If
         Next

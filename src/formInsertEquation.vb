@@ -31,7 +31,7 @@ Public Class formInsertEquation
     Public debug As Boolean = False
 
 #Region "Form Load / Close"
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub formInsertEquation_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         b = New Bitmap(PictureBox1.Width, PictureBox1.Height)
         g = Graphics.FromImage(b)
         equation = New List(Of String)
@@ -183,7 +183,7 @@ Public Class formInsertEquation
                 If shown IsNot Nothing Then shown.Dispose()
             Finally
                 If img IsNot Nothing Then
-                    DirectCast(img, IDisposable).Dispose()
+                    img.Dispose()
                 End If
             End Try
         Catch ex As Exception
@@ -292,13 +292,13 @@ Public Class formInsertEquation
     ''' lands outside its braces.
     ''' </summary>
     Private Sub insertSpace(ByVal index As Integer)
-        Dim encloseCount As enclosing = New enclosing(0, equation.Count, 0, "{", "}")
+        Dim shortestEnclose As enclosing = New enclosing(0, equation.Count, 0, "{", "}")
         If enclose.Count >= 1 Then
             For Each doesEnclose As enclosing In enclose
                 If doesEnclose.endIndex >= (index - 1) And doesEnclose.startIndex <= (index - 1) Then
                     doesEnclose.endIndex += 1
-                    If doesEnclose.endIndex - doesEnclose.startIndex < encloseCount.endIndex - encloseCount.startIndex Then
-                        encloseCount = doesEnclose
+                    If doesEnclose.endIndex - doesEnclose.startIndex < shortestEnclose.endIndex - shortestEnclose.startIndex Then
+                        shortestEnclose = doesEnclose
                     End If
                     If doesEnclose.source >= index Then
                         doesEnclose.source += 1
@@ -316,7 +316,7 @@ Public Class formInsertEquation
                     End If
                 End If
             Next
-            encloseCount.endIndex -= 1
+            shortestEnclose.endIndex -= 1
         End If
         equation.Insert(index, "")
     End Sub
@@ -556,24 +556,24 @@ Public Class formInsertEquation
                 Do While k < enclose.Count
                     ' A group with no command before it (source -1) has nothing to remove.
                     If enclose(k).startIndex = currIndex AndAlso enclose(k).source <> -1 Then
-                        Dim maybeIndex As Integer = enclose(k).source
-                        equation.RemoveAt(maybeIndex)
+                        Dim commandIndex As Integer = enclose(k).source
+                        equation.RemoveAt(commandIndex)
                         ' The command came before the cursor's segment, which moves down one.
                         currIndex -= 1
-                        Dim g As Integer = 0
-                        Do While g < enclose.Count
-                            If enclose(g).source = maybeIndex Then
-                                enclose.RemoveAt(g)
+                        Dim j As Integer = 0
+                        Do While j < enclose.Count
+                            If enclose(j).source = commandIndex Then
+                                enclose.RemoveAt(j)
                                 ' Removal before position k shifts the outer loop's list, so k
                                 ' follows it.
-                                If k >= g Then
+                                If k >= j Then
                                     k -= 1
                                 End If
-                                g -= 1
+                                j -= 1
                             End If
-                            g += 1
+                            j += 1
                         Loop
-                        moveEnclosing(-1, maybeIndex)
+                        moveEnclosing(-1, commandIndex)
                     End If
                     k += 1
                 Loop
@@ -618,7 +618,7 @@ Public Class formInsertEquation
     ''' been checked without a break. With no enclosures at all, every segment collapses into one.
     ''' </summary>
     Private Sub clean(Optional ByVal moveTextCursor As Boolean = False)
-        Dim bool As Boolean = True
+        Dim canMerge As Boolean = True
         Dim index As Integer = 0
 
         Do While index <= equation.Count - 2
@@ -636,14 +636,14 @@ Public Class formInsertEquation
 
                     If enclose.IndexOf(i) = enclose.Count - 1 Then
 
-                        bool = True
+                        canMerge = True
                         For Each j As String In skip
                             If equation(index + 1) = j Then
-                                bool = False
+                                canMerge = False
                                 Exit For
                             End If
                         Next
-                        If bool = False Then
+                        If canMerge = False Then
 
                             Exit For
                         End If
@@ -878,7 +878,7 @@ Public Class formInsertEquation
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
-    Private Sub Form1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown, PictureBox1.KeyDown, Button1.KeyDown
+    Private Sub formInsertEquation_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown, PictureBox1.KeyDown, Button1.KeyDown
         Select Case e.KeyCode
             Case Keys.Delete
                 delete()
@@ -905,7 +905,7 @@ Public Class formInsertEquation
         End Select
     End Sub
 
-    Private Sub Form1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub formInsertEquation_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         Select Case AscW(e.KeyChar)
             ' Keys.Back is 8, the same as the backspace character; it is handled in KeyDown
             ' instead.

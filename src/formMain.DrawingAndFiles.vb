@@ -9,7 +9,7 @@ Partial Public Class formMain
         ' AutoScrollPosition reads back negative offsets but is set with positive ones, hence
         ' Math.Abs on restore. Scrolling to the top first makes the assigned locations absolute
         ' within the panel.
-        Dim rxn = New Point(panelPages.AutoScrollPosition.X, panelPages.AutoScrollPosition.Y)
+        Dim oldScroll = New Point(panelPages.AutoScrollPosition.X, panelPages.AutoScrollPosition.Y)
         panelPages.AutoScrollPosition = New Point(0, 0)
         ' Centres a 100-pixel-wide thumbnail. For example, a panel 160 wide gives x = 30.
         Dim x As Integer = (panelPages.Width - 100) / 2
@@ -17,7 +17,7 @@ Partial Public Class formMain
             pages(n).icon.Location = New Point(x, y)
             y += (pages(n).icon.Height + 10)
         Next
-        panelPages.AutoScrollPosition = New Point(Math.Abs(rxn.X), Math.Abs(rxn.Y))
+        panelPages.AutoScrollPosition = New Point(Math.Abs(oldScroll.X), Math.Abs(oldScroll.Y))
     End Sub
 
     Private Sub pageRecalculateNumbers()
@@ -622,9 +622,9 @@ Partial Public Class formMain
         ' subtracts it.
         currPage.items.Add(New item(item.types.text,
                                     enc.GetBytes(rtf),
-                                    New Rectangle(rtxtText.Location.X + 7 + 1,
+                                    New Rectangle(rtxtText.Location.X + resizeable.borderSize + 1,
                                                   rtxtText.Location.Y -
-                                                    CInt(0.3076 * rtxtTextTextbox.Font.SizeInPoints - 0.9643) * 0 + currScrollPos + 7,
+                                                    CInt(0.3076 * rtxtTextTextbox.Font.SizeInPoints - 0.9643) * 0 + currScrollPos + resizeable.borderSize,
                                                   rtxtText.obj.Width, rtxtText.obj.Height)))
     End Sub
 

@@ -89,9 +89,9 @@ Partial Public Class formMain
             Using bmp As New Bitmap(url) ' load image
                 ' set picture to image (copy it so the original isn't locked and the file can still be written to)
                 picInsPicturebox.Image = New Bitmap(bmp)
-                ' The 14 px is 7 px of frame on each side. Rendering adds the same 7 back to find
-                ' the picture's own position.
-                picInsertBox.Size = bmp.Size + New Size(14, 14)
+                ' The frame adds borderSize on each side. Rendering adds it back to find the
+                ' picture's own position.
+                picInsertBox.Size = bmp.Size + New Size(2 * resizeable.borderSize, 2 * resizeable.borderSize)
                 picInsertBox.Location = New Point(0, 0)
             End Using
             picInsShow()
@@ -120,7 +120,7 @@ Partial Public Class formMain
         picInsPicturebox.Image.Save(memStream, System.Drawing.Imaging.ImageFormat.Png) ' save image
         ' The image is kept as PNG bytes, so the page item does not depend on the picture box's
         ' bitmap. Panel coordinates plus currScrollPos give page coordinates.
-        currPage.items.Add(New item(item.types.image, memStream.ToArray, New Point(picInsertBox.Location.X + 7, picInsertBox.Location.Y + 7 + currScrollPos), New Size(picInsPicturebox.Width, picInsPicturebox.Height)))
+        currPage.items.Add(New item(item.types.image, memStream.ToArray, New Point(picInsertBox.Location.X + resizeable.borderSize, picInsertBox.Location.Y + resizeable.borderSize + currScrollPos), New Size(picInsPicturebox.Width, picInsPicturebox.Height)))
         memStream.Close()
 
         picInsHide()
@@ -146,7 +146,7 @@ Partial Public Class formMain
         mode = modes.equation
         changeMode()
         ' set size and location
-        equInsertBox.Size = New Size(300, 100) + New Size(14, 14)
+        equInsertBox.Size = New Size(300, 100) + New Size(2 * resizeable.borderSize, 2 * resizeable.borderSize)
         equInsertBox.Location = New Point(0, 0)
         ' set contents
         Try
@@ -183,7 +183,7 @@ Partial Public Class formMain
 
         ' Disposing the writer closes memStream, but MemoryStream.ToArray still works on a closed
         ' stream.
-        currPage.items.Add(New item(item.types.equation, memStream.ToArray, New Point(equInsertBox.Location.X + 7, equInsertBox.Location.Y + 7 + currScrollPos), New Size(equInsPicturebox.Width, equInsPicturebox.Height)))
+        currPage.items.Add(New item(item.types.equation, memStream.ToArray, New Point(equInsertBox.Location.X + resizeable.borderSize, equInsertBox.Location.Y + resizeable.borderSize + currScrollPos), New Size(equInsPicturebox.Width, equInsPicturebox.Height)))
         memStream.Close()
 
         equInsHide()
@@ -796,7 +796,7 @@ Partial Public Class formMain
         If Clipboard.ContainsImage Then
             ' The clipboard image is copied into a new Bitmap.
             picInsPicturebox.Image = New Bitmap(Clipboard.GetImage)
-            picInsertBox.Size = picInsPicturebox.Image.Size + New Size(14, 14)
+            picInsertBox.Size = picInsPicturebox.Image.Size + New Size(2 * resizeable.borderSize, 2 * resizeable.borderSize)
             picInsertBox.Location = New Point(0, 0)
             picInsShow()
         End If

@@ -14,14 +14,10 @@ Public Class formSymbol
     End Sub
 
     Private Sub panelMain_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles panelMain.MouseUp
-        Dim rowIndex As Integer
-        Dim columnIndex As Integer
         Dim charIndex As Integer
 
         ' Columns per row come from panelMain.Width \ charSize. For example, width 260 and
         ' charSize 24 give 10 columns, so a click at (50, 30) is row 1, column 2, index 12.
-        rowIndex = e.Y \ charSize
-        columnIndex = e.X \ charSize
         charIndex = coordsToIndex(e.X, e.Y)
 
         If charIndex > -1 Then

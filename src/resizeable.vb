@@ -88,7 +88,7 @@ Public Class resizeable
         moveOffsetPt = e.Location
         ' Resize or move is decided once, at the press, so passing over a handle mid-drag does not
         ' switch modes.
-        lockResizeMove = CType(IIf(isPointHandle(e.Location), locks.resize, locks.move), locks)
+        lockResizeMove = If(isPointHandle(e.Location), locks.resize, locks.move)
     End Sub
 
     Private Sub panelBorder_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles panelBorder.MouseMove
@@ -212,7 +212,7 @@ Public Class resizeable
         obj = innerObj
         obj.SuspendLayout()
         ' Anchoring all four sides stretches the inner control as the frame resizes.
-        obj.Anchor = CType(AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right, AnchorStyles)
+        obj.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
         obj.Location = New Point(borderSize, borderSize)
         obj.Size = New Size(panelBorder.Size.Width - (2 * borderSize), panelBorder.Size.Height - (2 * borderSize))
 

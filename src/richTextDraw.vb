@@ -178,7 +178,7 @@ Public Class richTextDraw
     End Sub
 
     Private Sub closeGroup()
-        Dim oldGroup As groupTypes = groups.Pop
+        groups.Pop()
         currStr = ""
     End Sub
 
